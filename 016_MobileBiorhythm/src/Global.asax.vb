@@ -1,0 +1,79 @@
+Imports System.Web
+Imports System.Web.SessionState
+Imports System.ComponentModel
+
+''' <summary>
+''' Application-wide event hooks for the site. Every handler below is empty, so these events keep
+''' default ASP.NET behavior.
+''' </summary>
+Public Class [Global]
+    Inherits System.Web.HttpApplication
+
+#Region " Component Designer Generated Code "
+
+    Public Sub New()
+        MyBase.New()
+
+        'This call is required by the Component Designer.
+        InitializeComponent()
+
+    End Sub
+
+    'Required by the Component Designer.
+    'Do not remove or modify.
+
+    Private components As System.ComponentModel.IContainer
+
+    <DebuggerStepThrough()> Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container()
+    End Sub
+
+#End Region
+
+    Sub Application_Start(ByVal sender As Object, ByVal e As EventArgs)
+
+        ' Fires when the application is started
+
+    End Sub
+
+    Sub Session_Start(ByVal sender As Object, ByVal e As EventArgs)
+
+        ' Fires when the session is started
+
+    End Sub
+
+    Sub Application_BeginRequest(ByVal sender As Object, ByVal e As EventArgs)
+
+        ' Fires at the beginning of each request
+
+    End Sub
+
+    Sub Application_AuthenticateRequest(ByVal sender As Object, ByVal e As EventArgs)
+
+        ' Fires upon attempting to authenticate the use
+
+    End Sub
+
+    ''' <summary>
+    ''' Nothing handles the error here, so ASP.NET's configured error handling decides what the
+    ''' client sees.
+    ''' </summary>
+    Sub Application_Error(ByVal sender As Object, ByVal e As EventArgs)
+
+        ' Fires when an error occurs
+
+    End Sub
+
+    Sub Session_End(ByVal sender As Object, ByVal e As EventArgs)
+
+        ' Fires when the session ends
+
+    End Sub
+
+    Sub Application_End(ByVal sender As Object, ByVal e As EventArgs)
+
+        ' Fires when the application ends
+
+    End Sub
+
+End Class
