@@ -3,6 +3,8 @@ Partial Public Class Form1
 
     Friend WithEvents lvListView As System.Windows.Forms.ListView
 
+    Private components As System.ComponentModel.IContainer
+
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
 	If disposing Then
 	    If Not components Is Nothing Then

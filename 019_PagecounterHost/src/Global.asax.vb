@@ -5,6 +5,13 @@ Partial Public Class [Global]
         InitializeComponent()
     End Sub
 
+    'Required by the Web Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        components = New System.ComponentModel.Container
+    End Sub
+
     ''' <summary>
     ''' ASP.NET binds these handlers by name, so renaming one stops it from running without any
     ''' error.
