@@ -33,6 +33,31 @@ Public Class Biorhythm
     Private s As String ' simple message
     Private _License As License
 
+    Public Sub New()
+        MyBase.New()
+        ' No instance is made without a valid licence key.
+        _License = LicenseManager.Validate(GetType(Biorhythm), Me)
+
+        'This call is required by the Component Designer.
+        InitializeComponent()
+
+        dToday = Date.Today
+        ' The labels start 70 pixels above the baseline and the "Today" text ends some 75 below
+        ' it; the scale labels start 215 pixels right of the chart.
+        iFromLeft = 8
+        iFromTop = 75
+        sSize = New Size(288, 160)
+        Me.Size = sSize
+        ' The combo button sits in the top right corner.
+        sButtonSize = New Size(16, 16)
+        rButtonRectangle = New Rectangle(New Point(sSize.Width - sButtonSize.Width, 0), sButtonSize)
+        ' One point a day, from seven days back to seven days ahead.
+        ReDim pPhysical(14)
+        ReDim pEmotional(14)
+        ReDim pIntellectual(14)
+        updateArrays()
+    End Sub
+
     Protected Overrides Sub OnPaint(ByVal pe As PaintEventArgs)
         MyBase.OnPaint(pe)
         Dim g As Graphics = pe.Graphics
