@@ -44,4 +44,13 @@ Public Class WindowsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ImagelistComboHoldsTheNineIconsAfterLoad()
+        Using f = Shown(New Imagelist.Form1())
+            Dim cb = CType(f.Controls("cbIcons"), ComboBox)
+            Assert.Equal(9, cb.Items.Count)
+            Assert.All(cb.Items.Cast(Of Object)(), Sub(i) Assert.Equal(New Size(32, 32), CType(i, Image).Size))
+        End Using
+    End Sub
+
 End Class
