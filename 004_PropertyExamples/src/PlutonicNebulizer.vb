@@ -225,6 +225,22 @@ Public Class PlutonicNebulizer
         End Set
     End Property
 
+    ' Class type w/ expandable type converter, serialized as its Width and Height...
+
+    Private _FootPrint As New FootPrint
+
+    <DescriptionAttribute("Area the blast covers"), _
+    CategoryAttribute("Coordinates"), _
+    DesignerSerializationVisibility(DesignerSerializationVisibility.Content)> _
+    Public Property FootPrint() As FootPrint
+        Get
+            Return _FootPrint
+        End Get
+        Set(ByVal Value As FootPrint)
+            _FootPrint = Value
+        End Set
+    End Property
+
 #End Region
 
 End Class

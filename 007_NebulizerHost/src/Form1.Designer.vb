@@ -17,13 +17,13 @@ Partial Class Form1
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
     'Do not modify it using the code editor.
-    Friend WithEvents PlutonicNebulizer1 As PlutonicNebulizer.PlutonicNebulizer
+    Friend WithEvents PlutonicNebulizer1 As PropertyExamples.PlutonicNebulizer
     Friend WithEvents PropertyGrid1 As System.Windows.Forms.PropertyGrid
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
         Dim AppSettingsReader1 As System.Configuration.AppSettingsReader = New System.Configuration.AppSettingsReader
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Form1))
-        Me.PlutonicNebulizer1 = New PlutonicNebulizer.PlutonicNebulizer(Me.components)
+        Me.PlutonicNebulizer1 = New PropertyExamples.PlutonicNebulizer(Me.components)
         Me.PropertyGrid1 = New System.Windows.Forms.PropertyGrid
         Me.SuspendLayout()
         '
@@ -41,7 +41,7 @@ Partial Class Form1
         Me.PlutonicNebulizer1.FourDimensions.Y = 4
         Me.PlutonicNebulizer1.FourDimensions.Z = 54
         Me.PlutonicNebulizer1.PhoneNumber = CType(AppSettingsReader1.GetValue("PlutonicNebulizer1.PhoneNumber", GetType(System.String)), String)
-        Me.PlutonicNebulizer1.Targeting = CType(1, PlutonicNebulizer.Target)
+        Me.PlutonicNebulizer1.Targeting = CType(1, PropertyExamples.Target)
         Me.PlutonicNebulizer1.WideBlast = CType(AppSettingsReader1.GetValue("PlutonicNebulizer1.WideBlast", GetType(System.Boolean)), Boolean)
         '
         'PropertyGrid1
