@@ -35,14 +35,18 @@ Public Class WebForm1
 #End Region
 
     'Declare our variables
-    Dim dDateOfBirth, dToday As DateTime
+    Dim dDateOfBirth As DateTime, dToday As DateTime = Today
     ''' <summary>
     ''' One point per day over a 15-day window. Index 7 is today, and updateArrays fills indices 0
     ''' to 14.
     ''' </summary>
-    Dim pPhysical(), pEmotional(), pIntellectual() As PointF
+    Dim pPhysical(14), pEmotional(14), pIntellectual(14) As PointF
     Dim idaysAlive As Integer
-    Dim sFromLeft, sFromTop As Single
+    ''' <summary>
+    ''' Left edge and zero line of the chart: the labels 70 pixels above the line, the "Today" text
+    ''' 60 below it and the scale 215 to the right all fall inside the 300x175 image.
+    ''' </summary>
+    Dim sFromLeft As Single = 20, sFromTop As Single = 80
     Dim sSize As Size
     ''' <summary>
     ''' Image numbers come from Page.Cache, which is shared by every visitor to the application.

@@ -1,0 +1,49 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+
+''' <summary>
+''' The Web Forms pages over HTTP from the web host that web/start runs on 127.0.0.1:8080.
+''' </summary>
+Public Class WebTests
+
+    Private Shared ReadOnly SitesFolder As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../.."))
+
+    <Fact>
+    Public Sub PageCounterCountsEachRequestAndKeepsTheNextInItsFile()
+        Dim counts = Enumerable.Range(0, 3).Select(Function(i)
+                                                       Dim page As New WebPage("/pagecounterhost/PageCounterHost.aspx")
+                                                       Return CInt(Regex.Match(page.Html, "<B>([\d,]+)</B>").Groups(1).Value.Replace(",", ""))
+                                                   End Function).ToList()
+        Assert.Equal({counts(0) + 1, counts(0) + 2}, counts.Skip(1))
+        Dim xml = IO.File.ReadAllText(IO.Path.Combine(SitesFolder, "019_PagecounterHost/src/pagecounter.xml"))
+        Assert.Contains("<Hits>" & (counts(2) + 1) & "</Hits>", xml)
+    End Sub
+
+    <Fact>
+    Public Sub WebBiorhythmDrawsTheChartForTheChosenBirthDate()
+        Dim page As New WebPage("/webbiorhythm/WebForm1.aspx")
+        page.PostBack("__EVENTTARGET", "DropDownList1", "DropDownList1", "1980")
+        Dim born As New Date(1980, Today.Month, Math.Min(Today.Day, Date.DaysInMonth(1980, Today.Month)))
+        Assert.Contains("1980", page.TextOf("Calendar1"))
+        Assert.Contains(born.ToString("MMMM"), page.TextOf("Calendar1"))
+
+        page.PostBack("Button1", "Show biorhythm")
+        Assert.Equal("Biorhythm for " & born.ToLongDateString(), page.TextOf("Label1"))
+        Assert.EndsWith("You have lived " & (Today - born).Days & " days", page.TextOf("TextBox1"))
+        Dim src = Regex.Match(page.Html, "<img id=""Image1"" src=""([^""]+)""").Groups(1).Value
+        Assert.StartsWith("\WebBiorhythm\Images\", src)
+        Using client As New WebClient(), chart = New Bitmap(New IO.MemoryStream(client.DownloadData(WebPage.Host & src.Replace("\", "/"))))
+            Assert.Equal(New Size(300, 175), chart.Size)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WebBiorhythmDrawsNothingForADateAfterToday()
+        Dim page As New WebPage("/webbiorhythm/WebForm1.aspx")
+        page.PostBack("__EVENTTARGET", "Calendar1", "__EVENTARGUMENT", (Today.AddDays(3) - New Date(2000, 1, 1)).Days.ToString())
+        page.PostBack("Button1", "Show biorhythm")
+        Assert.DoesNotContain("id=""Image1""", page.Html)
+        Assert.Null(page.TextOf("Label1"))
+    End Sub
+
+End Class
