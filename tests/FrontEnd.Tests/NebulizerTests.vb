@@ -14,11 +14,26 @@ Public Class NebulizerTests
             .ConfigurationFile = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../..", appConfig))}
         Dim domain = AppDomain.CreateDomain(appConfig, Nothing, setup)
         Try
-            domain.DoCallBack(check)
+            domain.DoCallBack(AddressOf New Runner With {.Check = check}.Run)
+            Dim failure = CStr(domain.GetData("failure"))
+            If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure)
         Finally
             AppDomain.Unload(domain)
         End Try
     End Sub
+
+    ' Carries a failure back as text, since assertion exceptions don't cross domains.
+    <Serializable>
+    Private Class Runner
+        Public Check As CrossAppDomainDelegate
+        Public Sub Run()
+            Try
+                Check()
+            Catch ex As Exception
+                AppDomain.CurrentDomain.SetData("failure", ex.ToString())
+            End Try
+        End Sub
+    End Class
 
     <Fact>
     Public Sub NebulizerHostLoadsItsSettingsAndTheGridSelectsTheNebulizer()
