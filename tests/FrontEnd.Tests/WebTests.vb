@@ -46,4 +46,22 @@ Public Class WebTests
         Assert.Null(page.TextOf("Label1"))
     End Sub
 
+    <Fact>
+    Public Sub MobileBiorhythmShowsTheFirstFormThenTheReadingBehindItsLink()
+        Dim page As New WebPage("/mobilebiorhythm/MobileWebForm1.aspx")
+        Assert.Contains("id=""Label1""", page.Html)
+        Assert.DoesNotContain("id=""List1""", page.Html)
+        Dim href = WebUtility.HtmlDecode(Regex.Match(page.Html, "<a id=""Link1"" href=""([^""]+)""").Groups(1).Value)
+        page.Html = page.Send(WebPage.Host & href, Nothing)
+        Assert.DoesNotContain("id=""Label1""", page.Html)
+
+        Dim days = (Today - New Date(1980, 10, 24)).Days
+        Dim reading = Function(cycle As Integer) CInt(Math.Sin(days * (360 / cycle) * Math.PI / 180) * 100)
+        Dim items = Regex.Matches(page.Html, "<li>([^<]*)</li>").Cast(Of Match)().Select(Function(m) m.Groups(1).Value)
+        Assert.Equal({"Emotional: " & reading(28).ToString("#0;(#0);Zero"),
+                      "Physical: " & reading(23),
+                      "Intellectual: " & reading(33),
+                      "Today: " & Math.Ceiling((reading(28) + reading(23) + reading(33)) / 3 / 10) & " of 10"}, items)
+    End Sub
+
 End Class
