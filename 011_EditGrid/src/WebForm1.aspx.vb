@@ -37,9 +37,7 @@ Public Class WebForm1
         ' Postbacks skip the database and work from the session copy stored below.
         If Not Page.IsPostBack Then  'Only first time the page loads...
 
-            Dim strConnection As String = "workstation id=WORKSTATION01;packet size=4096;user id=sa;" _
-                & "integrated security=SSPI;data source=dbserver.example;persist security info=False;" _
-                & "initial catalog=Northwind"
+            Dim strConnection As String = System.Configuration.ConfigurationManager.ConnectionStrings("Northwind").ConnectionString
             Dim cnData As New System.Data.SqlClient.SqlConnection(strConnection)
 
             cnData.Open()

@@ -21,6 +21,7 @@ Partial Class Form1
 	'It can be modified using the Windows Form Designer.  
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Dim configurationAppSettings As System.Configuration.AppSettingsReader = New System.Configuration.AppSettingsReader
         Me.cbFindString = New System.Windows.Forms.ComboBox
         Me.SqlConnection1 = New System.Data.SqlClient.SqlConnection
         Me.Label1 = New System.Windows.Forms.Label
@@ -35,8 +36,7 @@ Partial Class Form1
         '
         'SqlConnection1
         '
-        Me.SqlConnection1.ConnectionString = "initial catalog=Northwind;integrated security=SSPI;persist security info=False;w" & _
-            "orkstation id=devbox.example;packet size=4096"
+        Me.SqlConnection1.ConnectionString = CType(configurationAppSettings.GetValue("SqlConnection1.ConnectionString", GetType(System.String)), String)
         '
         'Label1
         '

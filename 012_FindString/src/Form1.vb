@@ -61,7 +61,7 @@ Public Class Form1
                         If cbFindString.Text.Length > 0 Then AutoComplete(cbFindString, cbFindString.Text.Remove(cbFindString.Text.Length - 1, 1))
 
                     Case Else
-                        AutoComplete(cbFindString, cbFindString.Text)
+                        AutoComplete(cbFindString, cbFindString.Text.Substring(0, cbFindString.SelectionStart) & e.KeyChar)
                         cbFindString.DroppedDown = True
                 End Select
 

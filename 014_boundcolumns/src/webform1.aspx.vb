@@ -38,9 +38,7 @@ Partial Public Class WebForm1
 	''' </summary>
 	Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		'Put user code to initialize the page here
-           Dim strConnectionString As String = "workstation id=dbserver.example;packet size=4096;user id=sa;integrated " & _
-			"security=SSPI;data source=dbserver.example;persist security info=False;initial catalog" & _
-			"=Northwind"
+           Dim strConnectionString As String = System.Configuration.ConfigurationManager.ConnectionStrings("Northwind").ConnectionString
            Dim objConnection As New SqlConnection(strConnectionString)
 
            objConnection.Open()

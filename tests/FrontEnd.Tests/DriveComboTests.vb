@@ -12,10 +12,6 @@ Public Class DriveComboTests
 
     <Fact>
     Public Sub DrivesListsTheMachinesDrivesAndShowsTheChosenOne()
-        NebulizerTests.WithConfigOf("008_DriveCombo/src/App.config", AddressOf ShowDrives)
-    End Sub
-
-    Private Shared Sub ShowDrives()
         Using f = WindowsTests.Shown(New DriveCombo.Drives())
             Dim letters = CType(f.GetType().GetField("alDrives", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ArrayList) _
                 .Cast(Of Object)().Select(Function(d) CStr(d.GetType().GetProperty("DriveLetter", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))).ToList()

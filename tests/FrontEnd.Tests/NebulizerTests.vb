@@ -5,42 +5,8 @@ Imports PropertyExamples
 
 Public Class NebulizerTests
 
-    ''' <summary>
-    ''' Runs check in an application domain that reads the given part's own App.config.
-    ''' </summary>
-    Public Shared Sub WithConfigOf(ByVal appConfig As String, ByVal check As CrossAppDomainDelegate)
-        Dim setup As New AppDomainSetup With {
-            .ApplicationBase = AppDomain.CurrentDomain.BaseDirectory,
-            .ConfigurationFile = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../..", appConfig))}
-        Dim domain = AppDomain.CreateDomain(appConfig, Nothing, setup)
-        Try
-            domain.DoCallBack(AddressOf New Runner With {.Check = check}.Run)
-            Dim failure = CStr(domain.GetData("failure"))
-            If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure)
-        Finally
-            AppDomain.Unload(domain)
-        End Try
-    End Sub
-
-    ' Carries a failure back as text, since assertion exceptions don't cross domains.
-    <Serializable>
-    Private Class Runner
-        Public Check As CrossAppDomainDelegate
-        Public Sub Run()
-            Try
-                Check()
-            Catch ex As Exception
-                AppDomain.CurrentDomain.SetData("failure", ex.ToString())
-            End Try
-        End Sub
-    End Class
-
     <Fact>
     Public Sub NebulizerHostLoadsItsSettingsAndTheGridSelectsTheNebulizer()
-        WithConfigOf("007_NebulizerHost/src/App.config", AddressOf LoadNebulizerHost)
-    End Sub
-
-    Private Shared Sub LoadNebulizerHost()
         Using closer As New MessageBoxCloser(), f = WindowsTests.Shown(New NebulizerHost.Form1())
             Assert.Equal({"In prop example - coords new"}, closer.Texts)
             Dim grid = CType(f.Controls("PropertyGrid1"), PropertyGrid)

@@ -22,11 +22,27 @@ Public Class WebPage
         For Each m As Match In Regex.Matches(Html, "<input type=""hidden"" name=""(__\w+)""[^>]*?value=""([^""]*)""")
             form(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value)
         Next
+        ' Text boxes and drop-down lists post their values, as a browser's do.
+        For Each m As Match In Regex.Matches(Html, "<input [^>]*type=""text""[^>]*>")
+            Dim attribute = Function(a As String) Regex.Match(m.Value, " " & a & "=""([^""]*)""").Groups(1).Value
+            form(attribute("name")) = WebUtility.HtmlDecode(attribute("value"))
+        Next
+        For Each m As Match In Regex.Matches(Html, "<select name=""([^""]+)""[^>]*>(.*?)</select>", RegexOptions.Singleline)
+            Dim chosen = Regex.Match(m.Groups(2).Value, "<option selected=""selected"" value=""([^""]*)""")
+            If Not chosen.Success Then chosen = Regex.Match(m.Groups(2).Value, "<option value=""([^""]*)""")
+            If chosen.Success Then form(m.Groups(1).Value) = WebUtility.HtmlDecode(chosen.Groups(1).Value)
+        Next
         For i = 0 To fields.Length - 1 Step 2
             form(fields(i)) = fields(i + 1)
         Next
         Html = Send(url, String.Join("&", form.Select(Function(kv) Uri.EscapeDataString(kv.Key) & "=" & Uri.EscapeDataString(kv.Value))))
         Return Html
+    End Function
+
+    ''' <summary>Follows the n-th postback link whose text is linkText.</summary>
+    Public Function Click(ByVal linkText As String, Optional ByVal n As Integer = 0) As String
+        Dim links = Regex.Matches(Html, "__doPostBack\(&#39;([^&]+)&#39;,&#39;([^&]*)&#39;\)""[^>]*>" & Regex.Escape(linkText) & "</a>")
+        Return PostBack("__EVENTTARGET", links(n).Groups(1).Value, "__EVENTARGUMENT", links(n).Groups(2).Value)
     End Function
 
     ''' <summary>The text of the element with this id, tags removed.</summary>

@@ -64,4 +64,47 @@ Public Class WebTests
                       "Today: " & Math.Ceiling((reading(28) + reading(23) + reading(33)) / 3 / 10) & " of 10"}, items)
     End Sub
 
+    ''' <summary>The grid's product rows as price and name.</summary>
+    Private Shared Function Products(ByVal page As WebPage) As List(Of String())
+        Return Regex.Matches(page.Html, "<td>([\d.,]+)</td><td>([^<]+)</td>").Cast(Of Match)() _
+            .Select(Function(m) New String() {m.Groups(1).Value, m.Groups(2).Value}).ToList()
+    End Function
+
+    <Fact>
+    Public Sub EditGridShowsFiltersEditsDeletesAndPagesACategorysProducts()
+        Dim page As New WebPage("/editgrid/WebForm1.aspx")
+        Assert.Equal("22 items in this category.", page.TextOf("lblRecords"))
+        Assert.Equal(10, Products(page).Count)
+        Assert.Equal("Lemon Fizz", Products(page)(0)(1))
+
+        page.PostBack("__EVENTTARGET", "ddCategories", "ddCategories", "2")
+        Assert.Equal("4 items in this category.", page.TextOf("lblRecords"))
+        Assert.Equal({"Hot Pepper Sauce", "Herb Mustard", "Onion Relish", "Garlic Spread"}, Products(page).Select(Function(p) p(1)))
+
+        page.Click("Edit", 1)
+        Dim box = Regex.Match(page.Html, "name=""([^""]+Textbox1)""").Groups(1).Value
+        page.PostBack("__EVENTTARGET", Regex.Match(page.Html, "__doPostBack\(&#39;([^&]+)&#39;,&#39;&#39;\)"">Update").Groups(1).Value, box, "12.34")
+        Assert.Equal({"12.34", "Herb Mustard"}, Products(page)(1))
+        page.PostBack("__EVENTTARGET", "ddCategories", "ddCategories", "3")
+        page.PostBack("__EVENTTARGET", "ddCategories", "ddCategories", "2")
+        Assert.Equal({"12.34", "Herb Mustard"}, Products(page)(1))
+
+        page.Click("Delete", 0)
+        Assert.Equal("3 items in this category.", page.TextOf("lblRecords"))
+        Assert.DoesNotContain("Hot Pepper Sauce", page.Html)
+
+        page.PostBack("__EVENTTARGET", "ddCategories", "ddCategories", "1")
+        page.Click("3")
+        Assert.Equal({"Cherry Cola", "Vanilla Latte"}, Products(page).Select(Function(p) p(1)))
+    End Sub
+
+    <Fact>
+    Public Sub BoundColumnsShowsTheCategoriesAPageAtATime()
+        Dim page As New WebPage("/boundcolumns/webform1.aspx")
+        Dim names = Function() Regex.Matches(page.Html, "<td>\d+</td><td>([^<]+)</td>").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToList()
+        Assert.Equal({"Beverages", "Condiments", "Confections", "Dairy Products", "Grains/Cereals"}, names())
+        page.Click("2")
+        Assert.Equal({"Meat/Poultry", "Produce", "Seafood"}, names())
+    End Sub
+
 End Class

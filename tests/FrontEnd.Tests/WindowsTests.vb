@@ -53,4 +53,24 @@ Public Class WindowsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub FindStringListsTheCustomersAndCompletesWhatIsTyped()
+        Using f = Shown(New FindString.Form1())
+            Dim cb = CType(f.Controls("cbFindString"), ComboBox)
+            Assert.Equal(15, cb.Items.Count)
+            Assert.Equal("Alder Street Grocers", cb.Items(0))
+            Assert.Equal("Items: 15", f.Controls("Label1").Text)
+
+            Dim type = Sub(c As Char) GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(cb, {New KeyPressEventArgs(c)})
+            type("M"c)
+            Assert.Equal("Maple Lane Imports", cb.Text)
+            type("a"c)
+            Assert.Equal("Maple Lane Imports", cb.SelectedItem)
+            Assert.Equal(2, cb.SelectionStart)
+            type(ChrW(27))
+            Assert.Equal(-1, cb.SelectedIndex)
+            Assert.Equal("", cb.Text)
+        End Using
+    End Sub
+
 End Class
