@@ -1,7 +1,7 @@
 Imports System.Collections
 Imports System.Windows.Forms
 
-Namespace Sortroutines
+Namespace Global.Sortroutines
 
     ''' <summary>
     ''' Orders ListView items by the text of one column, in the list view's Sorting order. An item

@@ -49,14 +49,12 @@ Public Class TdsServer
                     Dim message() As Byte = ReadMessage(stream, type)
                     If message Is Nothing Then Exit Do
                     Dim reply As New MemoryStream
+                    Dim loggedIn As Boolean = True
                     Select Case type
                         Case &H12 ' PRELOGIN
                             PreLoginReply(reply)
                         Case &H10 ' LOGIN7
-                            If Not LoginReply(message, reply, packetSize) Then
-                                SendMessage(stream, reply.ToArray(), packetSize)
-                                Exit Do
-                            End If
+                            loggedIn = LoginReply(message, reply, packetSize)
                         Case &H1 ' SQL batch
                             BatchReply(message, reply)
                         Case &H6 ' attention
@@ -66,6 +64,8 @@ Public Class TdsServer
                             Done(reply, &H2, 0, 0)
                     End Select
                     SendMessage(stream, reply.ToArray(), packetSize)
+                    ' A refused login ends the connection after its error.
+                    If Not loggedIn Then Exit Do
                 Loop
             End Using
         Catch ex As IOException

@@ -175,6 +175,9 @@ Namespace System.Management
     ''' </summary>
     Friend Module Wmi
         Friend Const DefaultNamespace As String = "root\cimv2"
+        ' Win32_LogicalDisk descriptions, by DriveType code.
+        Private ReadOnly DiskDescriptions() As String = {"Unknown", "No Root Directory", "Removable Disk", _
+            "Local Fixed Disk", "Network Connection", "CD-ROM Disc", "RAM Disk"}
         Private ReadOnly Classes() As String = {"Win32_LogicalDisk", "Win32_OperatingSystem", "Win32_ComputerSystem", _
             "Win32_Processor", "Win32_BIOS", "Win32_TimeZone", "Win32_Service", "Win32_Share"}
 
@@ -220,8 +223,6 @@ Namespace System.Management
                     For Each d As DriveInfo In DriveInfo.GetDrives()
                         ' DriveInfo's DriveType numbers are WMI's: 2 removable, 3 local, 4 network, 5 CD, 6 RAM.
                         Dim code As Integer = CInt(d.DriveType)
-                        Dim descriptions() As String = {"Unknown", "No Root Directory", "Removable Disk", _
-                            "Local Fixed Disk", "Network Connection", "CD-ROM Disc", "RAM Disk"}
                         Dim media As Object = Nothing
                         If code = 3 Then media = 12UI ' fixed hard disk media
                         If code = 2 Then media = 11UI ' removable media other than floppy
@@ -232,7 +233,7 @@ Namespace System.Management
                             label = d.VolumeLabel
                             format = d.DriveFormat
                         End If
-                        all.Add(Instance("DeviceID", d.Name, "Description", descriptions(code), "DriveType", CUInt(code), _
+                        all.Add(Instance("DeviceID", d.Name, "Description", DiskDescriptions(code), "DriveType", CUInt(code), _
                             "MediaType", media, "FileSystem", format, "Size", size, "FreeSpace", free, "VolumeName", label))
                     Next
                 Case "win32_operatingsystem"
