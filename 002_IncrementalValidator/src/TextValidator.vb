@@ -172,7 +172,8 @@ Public Class TextValidator
             End If
         End If
         'check for a regular expression: if none, return string.empty
-        If Not ctrlProps.regularExp.Equals(String.Empty) Or ctrlProps.regularExp.Equals("None") Then
+        ' The = and <> operators treat a regularExp still Nothing (no pattern set) as empty.
+        If ctrlProps.regularExp <> String.Empty Or ctrlProps.regularExp = "None" Then
 
             ' Each Case is a numeric string because an enum value stored in the String field
             ' becomes its number, so USPhone is "1" through InternetEmail as "5"; None ("0") falls
@@ -180,9 +181,8 @@ Public Class TextValidator
             Select Case ctrlProps.regularExp
                 'match the regular expression first to the input pattern
                 Case CType(1, String)            'USPhone
-                    ' Match searches anywhere in the text, so extra characters around a valid
-                    ' number still pass, for example "x555-1234y".
-                    Dim phoneObj As New Regex("((\(\d{3}\) ?)|(\d{3}-))?\d{3}-\d{4}")
+                    ' Anchored, so the whole text must be the number: "x555-1234y" fails.
+                    Dim phoneObj As New Regex("^((\(\d{3}\) ?)|(\d{3}-))?\d{3}-\d{4}$")
                     Dim phoneMatch As Match = phoneObj.Match(ctrlTb.Text)
                     If (Not phoneMatch.Success) Then
                         ctrl.BackColor = ctrlProps.errColor
@@ -191,7 +191,7 @@ Public Class TextValidator
 
 
                 Case CType(2, String)           'Social Security Number
-                    Dim socSecObj As New Regex("\d{3}-\d{2}-\d{4}")
+                    Dim socSecObj As New Regex("^\d{3}-\d{2}-\d{4}$")
                     Dim socSecMatch As Match = socSecObj.Match(ctrlTb.Text)
                     If (Not socSecMatch.Success) Then
                         ctrl.BackColor = ctrlProps.errColor
@@ -199,9 +199,9 @@ Public Class TextValidator
                     End If
 
                 Case CType(3, String)           'Zip Code
-                    ' Accepts five digits with an optional four-digit suffix, for example "12345"
-                    ' or "12345-6789".
-                    Dim zipObj As New Regex("\d{5}(-\d{4})?")
+                    ' Accepts only five digits with an optional four-digit suffix, for example
+                    ' "12345" or "12345-6789".
+                    Dim zipObj As New Regex("^\d{5}(-\d{4})?$")
                     Dim zipMatch As Match = zipObj.Match(ctrlTb.Text)
                     If (Not zipMatch.Success) Then
                         ctrl.BackColor = ctrlProps.errColor

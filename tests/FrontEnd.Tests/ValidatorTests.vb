@@ -32,6 +32,18 @@ Public Class ValidatorTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ABoxGivenNoPatternPassesOnceItHoldsText()
+        Using closer As New MessageBoxCloser(), f = WindowsTests.Shown(New ValidatorExample.Form1())
+            Dim box As New TextBox()
+            f.Controls.Add(box)
+            Validator(f).SetRequiredField(box, True)
+            box.Text = "Ann"
+            Assert.False(Validate(box))
+            Assert.Empty(closer.Texts)
+        End Using
+    End Sub
+
     <Theory>
     <InlineData(ValidateStrings.USPhone, "(555) 555-0123", "555-01")>
     <InlineData(ValidateStrings.SocialSecurity, "123-45-6789", "123456789")>
