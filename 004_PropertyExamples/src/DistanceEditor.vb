@@ -31,7 +31,7 @@ Public Class DistanceEditor
          .Size = New System.Drawing.Size(50, 150)
          .Minimum = 0
          .Maximum = CDec(10000)
-         .Hexadecimal = True
+         .Hexadecimal = False
          ' A stored value outside 0 to 10000 makes this assignment throw.
          .Value = CDec(CInt(value))
       End With

@@ -26,7 +26,9 @@ Public Class DriveEditor
         ' The dialog result is ignored, so whatever dDrive holds on close is returned.
         drvForm.ShowDialog()
 
-        Return drvForm.dDrive
+        Dim returnVal As Object = drvForm.dDrive
+        drvForm.Dispose()
+        Return returnVal
     End Function
 
 End Class

@@ -40,11 +40,11 @@ Public Class NebulizerTests
     End Class
 
     <Fact>
-    Public Sub DistanceEditorReturnsTheValueChosenInItsHexadecimalBox()
+    Public Sub DistanceEditorShowsAndReturnsTheDistanceInDecimal()
         Dim service As New EditorService With {.Pick = Sub(c)
                                                           Dim nud = CType(c, NumericUpDown)
-                                                          Assert.True(nud.Hexadecimal)
                                                           Assert.Equal(2500D, nud.Value)
+                                                          Assert.Equal("2500", nud.Text)
                                                           nud.Value = 4096
                                                       End Sub}
         Assert.Equal(4096, New DistanceEditor().EditValue(Nothing, service, 2500))
