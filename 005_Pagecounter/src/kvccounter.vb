@@ -15,6 +15,10 @@ Public Class PageCounter
     Private iCounter As Integer
     Private dLastAccess As Date
     Private sfilename As String
+    ''' <summary>
+    ''' Taken around each read and write of the counter file, which every request shares.
+    ''' </summary>
+    Private Shared ReadOnly fileLock As New Object
 
  
     <Bindable(True), Category("Appearance"), DefaultValue("")> _
@@ -66,10 +70,14 @@ Public Class PageCounter
         End With
         ' Incrementing after drawing means the page shows this view's number while the file keeps
         ' the next one. On the first view, the init step writes 1 and this page shows 1. The file
-        ' then holds 2.
-        iCounter = iCounter + 1
-        dLastAccess = Now
-        writeXMLFile()
+        ' then holds 2. The count is read again under the lock, so a hit that another request
+        ' stored since the init step is kept.
+        SyncLock fileLock
+            updateCounter()
+            iCounter = iCounter + 1
+            dLastAccess = Now
+            writeXMLFile()
+        End SyncLock
     End Sub
 
     Private Sub updateCounter()
@@ -102,26 +110,29 @@ Public Class PageCounter
     End Sub
 
     Private Sub readXMLFile()
-        Dim oRead As New XmlTextReader(sfilename)
-        With oRead
-            Do While .Read
-                If .Name = "Hits" Then
-                    iCounter = CInt(.ReadString)
-                    .Read()
-                    ' This relies on "Last" directly following "Hits", which holds because the
-                    ' writer adds no indentation or whitespace.
-                    dLastAccess = CDate(.ReadString)
-                    .Close()
-                End If
-            Loop
-        End With
+        Using oRead As New XmlTextReader(sfilename)
+            With oRead
+                Do While .Read
+                    If .Name = "Hits" Then
+                        iCounter = CInt(.ReadString)
+                        .Read()
+                        ' This relies on "Last" directly following "Hits", which holds because the
+                        ' writer adds no indentation or whitespace.
+                        dLastAccess = CDate(.ReadString)
+                        .Close()
+                    End If
+                Loop
+            End With
+        End Using
     End Sub
 
     Private Sub WebCustomControl1_Init(ByVal sender As Object, _
               ByVal e As System.EventArgs) Handles MyBase.Init
         ' "./" resolves against the page's folder, so every page in that folder shares one file.
         sfilename = Page.Server.MapPath("./pagecounter.xml")
-        updateCounter()
+        SyncLock fileLock
+            updateCounter()
+        End SyncLock
     End Sub
 End Class
 

@@ -49,9 +49,11 @@ Public Class WebForm1
     Dim sFromLeft As Single = 20, sFromTop As Single = 80
     Dim sSize As Size
     ''' <summary>
-    ''' Image numbers come from Page.Cache, which is shared by every visitor to the application.
+    ''' Image numbers come from Page.Cache, which is shared by every visitor to the application, so
+    ''' each is taken and saved under imageLock.
     ''' </summary>
     Dim iImageNumber As Integer
+    Private Shared ReadOnly imageLock As New Object
 
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Put user code to initialize the page here
@@ -61,9 +63,9 @@ Public Class WebForm1
             updateDropdown()
             Calendar1.TodaysDate = Today
             Calendar1.SelectedDate = Today
-            ' Each first (non-postback) visit resets the shared counter to 0, so image file names
-            ' are reused from biorhythm0 onward.
-            Page.Cache.Item("iImageNumber") = 0
+            ' The shared counter starts at 0 once; a later visitor's first view leaves it alone, so
+            ' no one overwrites another visitor's chart file.
+            If Page.Cache.Item("iImageNumber") Is Nothing Then Page.Cache.Item("iImageNumber") = 0
         End If
 
         ' Results are hidden on every request and only Button1_Click shows them again, so changing
@@ -170,22 +172,25 @@ Public Class WebForm1
         g.DrawString(sText, font, Brushes.Green, sFromLeft + 210 - iTextWidth, sFromTop - 70)
 
         'Save our chart in the WWWroot
-        iImageNumber = CInt(Page.Cache.Item("iImageNumber"))
-        ' The leading slash resolves from the site root, so the images folder must exist there and
-        ' the worker process must be able to write to it.
-        labelLayout = Server.MapPath("/webbiorhythm/images/biorhythm" & iImageNumber & ".bmp")
-        If System.IO.File.Exists(labelLayout) = True Then
-            System.IO.File.Delete(labelLayout)
-        End If
+        SyncLock imageLock
+            iImageNumber = CInt(Page.Cache.Item("iImageNumber"))
+            ' The leading slash resolves from the site root, so the images folder must exist there
+            ' and the worker process must be able to write to it.
+            labelLayout = Server.MapPath("/webbiorhythm/images/biorhythm" & iImageNumber & ".bmp")
+            If System.IO.File.Exists(labelLayout) = True Then
+                System.IO.File.Delete(labelLayout)
+            End If
 
-        iBitmap.Save(labelLayout)
-        Dim sImagePath As String = "\WebBiorhythm\Images\biorhythm" & iImageNumber & ".bmp"
-        Image1.ImageUrl = sImagePath
-        ' The counter moves on after each save, so consecutive charts get different file names and
-        ' URLs.
-        iImageNumber = iImageNumber + 1
-        Page.Cache.Item("iImageNumber") = iImageNumber
+            iBitmap.Save(labelLayout)
+            Dim sImagePath As String = "\WebBiorhythm\Images\biorhythm" & iImageNumber & ".bmp"
+            Image1.ImageUrl = sImagePath
+            ' The counter moves on after each save, so consecutive charts get different file names
+            ' and URLs.
+            iImageNumber = iImageNumber + 1
+            Page.Cache.Item("iImageNumber") = iImageNumber
+        End SyncLock
 
+        font.Dispose()
         iBitmap.Dispose()
         g.Dispose()
 

@@ -183,6 +183,8 @@ Public Class WebForm1
 
         With DataGrid1
             .EditItemIndex = -1
+            ' Deleting the only row of the last page leaves that page empty, so the grid steps back.
+            If .CurrentPageIndex > 0 And .CurrentPageIndex * .PageSize >= dvProductView.Count Then .CurrentPageIndex -= 1
             .DataSource = dvProductView
             .DataBind()
         End With
@@ -191,7 +193,8 @@ Public Class WebForm1
 
     Private Sub UpdateDataView()
         ' The page instance is new on every request, so the table and view come back from the
-        ' session each time.
+        ' session each time. Once the session has expired it holds none, and the page starts again.
+        If Session("Products") Is Nothing Then Response.Redirect(Request.RawUrl)
         dtProductTable = CType(Session("Products"), DataTable)
         dvProductView = dtProductTable.DefaultView
         'Reset the filter, because we're playing around with the datatables

@@ -9,7 +9,7 @@ Public Class WebPage
     Public Const Host As String = "http://127.0.0.1:8080"
     Public Html As String
     Private ReadOnly url As String
-    Private ReadOnly cookies As New CookieContainer
+    Public Cookies As New CookieContainer
 
     Public Sub New(ByVal path As String)
         url = Host & path
@@ -53,7 +53,7 @@ Public Class WebPage
 
     Public Function Send(ByVal address As String, ByVal body As String) As String
         Dim req = CType(WebRequest.Create(address), HttpWebRequest)
-        req.CookieContainer = cookies
+        req.CookieContainer = Cookies
         If body IsNot Nothing Then
             req.Method = "POST"
             req.ContentType = "application/x-www-form-urlencoded"

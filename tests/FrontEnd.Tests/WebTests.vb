@@ -20,6 +20,16 @@ Public Class WebTests
     End Sub
 
     <Fact>
+    Public Sub PageCounterKeepsEveryHitOfRequestsThatComeTogether()
+        Dim hits = Function() CInt(Regex.Match(IO.File.ReadAllText(IO.Path.Combine(SitesFolder, "019_PagecounterHost/src/pagecounter.xml")), "<Hits>(\d+)</Hits>").Groups(1).Value)
+        Dim visit = Function() New WebPage("/pagecounterhost/PageCounterHost.aspx")
+        visit.Invoke()
+        Dim before = hits()
+        Task.WaitAll(Enumerable.Range(0, 20).Select(Function(i) Task.Run(visit)).ToArray())
+        Assert.Equal(before + 20, hits())
+    End Sub
+
+    <Fact>
     Public Sub WebBiorhythmDrawsTheChartForTheChosenBirthDate()
         Dim page As New WebPage("/webbiorhythm/WebForm1.aspx")
         page.PostBack("__EVENTTARGET", "DropDownList1", "DropDownList1", "1980")
@@ -34,6 +44,8 @@ Public Class WebTests
         Assert.StartsWith("\WebBiorhythm\Images\", src)
         Using client As New WebClient(), chart = New Bitmap(New IO.MemoryStream(client.DownloadData(WebPage.Host & src.Replace("\", "/"))))
             Assert.Equal(New Size(300, 175), chart.Size)
+            ' Inside the chart's box, below the lowest point a curve can reach.
+            Assert.Equal(Color.Bisque.ToArgb(), chart.GetPixel(100, 133).ToArgb())
         End Using
     End Sub
 
@@ -96,6 +108,15 @@ Public Class WebTests
         page.PostBack("__EVENTTARGET", "ddCategories", "ddCategories", "1")
         page.Click("3")
         Assert.Equal({"Cherry Cola", "Vanilla Latte"}, Products(page).Select(Function(p) p(1)))
+        page.Click("Delete", 1)
+        page.Click("Delete", 0)
+        Assert.Equal("20 items in this category.", page.TextOf("lblRecords"))
+        Assert.Equal(10, Products(page).Count)
+
+        ' A postback whose session has expired gets the page afresh.
+        page.Cookies = New CookieContainer()
+        page.PostBack("__EVENTTARGET", "ddCategories", "ddCategories", "2")
+        Assert.Equal("22 items in this category.", page.TextOf("lblRecords"))
     End Sub
 
     <Fact>
