@@ -23,17 +23,21 @@ Public Class Form1
         oCmd = New SqlCommand("SELECT CompanyName FROM Customers", SqlConnection1)
 
         SqlConnection1.Open()
-        oDR = oCmd.ExecuteReader()
+        Try
+            oDR = oCmd.ExecuteReader()
 
-        With cbFindString
-            ' Suppresses a repaint after each added name.
-            .BeginUpdate()
-            While oDR.Read()
-                .Items.Add(oDR.Item(0).ToString)
-            End While
-            .EndUpdate()
-        End With
-        SqlConnection1.Close()
+            With cbFindString
+                ' Suppresses a repaint after each added name.
+                .BeginUpdate()
+                While oDR.Read()
+                    .Items.Add(oDR.Item(0).ToString)
+                End While
+                .EndUpdate()
+            End With
+        Finally
+            ' Closing the connection also closes the reader, even when the query or a read throws.
+            SqlConnection1.Close()
+        End Try
 
         Label1.Text = "Items: " & cbFindString.Items.Count.ToString
 
