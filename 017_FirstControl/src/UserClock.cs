@@ -30,7 +30,7 @@ namespace FirstControl
 
         /// <summary>
         /// The timer is static, so every instance shares one timer; each constructor adds another
-        /// Tick handler and restarts it, and nothing removes the handlers.
+        /// Tick handler and restarts it, and Dispose removes that instance's handler.
         /// </summary>
         static System.Windows.Forms.Timer myTimer = new System.Windows.Forms.Timer();
 
@@ -51,8 +51,7 @@ namespace FirstControl
             mDateOfAppointment = DateAndTime.Now;
             myVariable = "Hello";
             ci = new CultureInfo("EN-us");
-            // Subscribing to the shared static timer keeps this instance reachable from the
-            // timer's Tick list after it is disposed.
+            // The shared static timer holds this instance in its Tick list until Dispose.
             myTimer.Tick += new EventHandler(this.TimerEventProcessor);
             myTimer.Interval = 1000;
             myTimer.Start();
@@ -77,8 +76,10 @@ namespace FirstControl
             // Fill and frame use a fixed 144 by 64 area regardless of the control's size; the
             // frame ends at 143 and 63 because a pen outline covers one pixel past its end
             // coordinates.
-            graphics.FillRectangle(new SolidBrush(mBackColor), 0, 0, 144, 64);
-            graphics.DrawRectangle(new System.Drawing.Pen(this.ForeColor), 0, 0, 143, 63);
+            using (SolidBrush backBrush = new SolidBrush(mBackColor))
+                graphics.FillRectangle(backBrush, 0, 0, 144, 64);
+            using (System.Drawing.Pen framePen = new System.Drawing.Pen(this.ForeColor))
+                graphics.DrawRectangle(framePen, 0, 0, 143, 63);
             textBrush = new SolidBrush(Color.Black);
             fontFamily = new FontFamily("Times New Roman");
             textFont = new Font(fontFamily, 24, FontStyle.Regular, GraphicsUnit.Pixel);
@@ -86,6 +87,17 @@ namespace FirstControl
             // The StringFormat built above is not passed here, so the text is placed from the
             // fixed point (10, 20) rather than centred.
             graphics.DrawString(clockDisplay, textFont, textBrush, pointF);
+            textFont.Dispose();
+            fontFamily.Dispose();
+            textBrush.Dispose();
+            stringFormat.Dispose();
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing)
+                myTimer.Tick -= new EventHandler(this.TimerEventProcessor);
+            base.Dispose(disposing);
         }
 
         protected override void OnSizeChanged(EventArgs e)

@@ -61,6 +61,26 @@ namespace FirstControl.Tests
             }
         }
 
+        private static WeakReference DisposedClock()
+        {
+            var clock = new UserClock();
+            clock.Dispose();
+            return new WeakReference(clock);
+        }
+
+        [Fact]
+        public void ADisposedClockIsLeftForTheCollector()
+        {
+            WeakReference clock = null;
+            var t = new System.Threading.Thread(() => clock = DisposedClock());
+            t.Start();
+            t.Join();
+            GC.Collect();
+            GC.WaitForPendingFinalizers();
+            GC.Collect();
+            Assert.False(clock.IsAlive);
+        }
+
         [Fact]
         public void TheTimersTickInvalidatesTheClock()
         {
