@@ -209,6 +209,7 @@ Partial Public Class Drives
         ' centred on the item's vertical midpoint.
         sf.LineAlignment = StringAlignment.Center
         e.Graphics.DrawString(sText, e.Font, brush, 20 + indent, e.Bounds.Top + e.Bounds.Height \ 2, sf)
+        sf.Dispose()
 
     End Sub
 
@@ -316,6 +317,7 @@ Partial Public Class Drives
                 lvDriveInfo.Items.Add(li)
             End If
         Next
+        mgtObject.Dispose()
 
     End Sub
 

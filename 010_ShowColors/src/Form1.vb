@@ -47,8 +47,10 @@ Public Class Form1
             sbrush = Brushes.Black
         End If
 
-        e.Graphics.DrawRectangle(New Pen(thisColor), rect)
-        e.Graphics.FillRectangle(New SolidBrush(thisColor), rect)
+        Using swatchPen As New Pen(thisColor), swatchBrush As New SolidBrush(thisColor)
+            e.Graphics.DrawRectangle(swatchPen, rect)
+            e.Graphics.FillRectangle(swatchBrush, rect)
+        End Using
         ' This grows the rectangle by one pixel so the black border falls outside the colored
         ' fill.
         rect.Inflate(+1, +1)

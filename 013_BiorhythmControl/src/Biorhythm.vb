@@ -114,7 +114,6 @@ Public Class Biorhythm
         g.DrawString(s, Font, Brushes.Green, iFromLeft + 210 - iText, iFromTop - 70)
         ' Draw Button:
         ControlPaint.DrawComboButton(g, rButtonRectangle, ButtonState.Normal)
-        g.Dispose()
     End Sub
     <Category("Birthday"), Description("Enter the birthday to generate biorythms")> _
     Public Property Birthdate() As DateTime
@@ -199,8 +198,10 @@ Public Class Biorhythm
         Me.Width = sSize.Width
         Me.Height = sSize.Height
         Invalidate()
+        MyBase.OnResize(e)
     End Sub
     Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        MyBase.OnMouseDown(e)
         ' The button stays drawn as pushed while the message box is open, because MessageBox.Show
         ' blocks until it closes.
         If rButtonRectangle.Contains(e.X, e.Y) Then
@@ -263,6 +264,7 @@ Public Class Biorhythm
             Dim sTitle As String = dToday.ToLongDateString & "    Born: " & dDateOfBirth.ToLongDateString
             MessageBox.Show(sAll, sTitle, MessageBoxButtons.OK, MessageBoxIcon.Information)
             ControlPaint.DrawComboButton(g, rButtonRectangle, ButtonState.Normal)
+            g.Dispose()
         End If
     End Sub
     ''' <summary>

@@ -42,18 +42,22 @@ Partial Public Class WebForm1
            Dim objConnection As New SqlConnection(strConnectionString)
 
            objConnection.Open()
-           Dim daDataAdapter As New SqlDataAdapter("SELECT  * from Categories", objConnection)
-           If objConnection.State = ConnectionState.Open Then
-               daDataAdapter.Fill(dtDataTable)
-               dvDataView = New DataView(dtDataTable)
+           Try
+               Dim daDataAdapter As New SqlDataAdapter("SELECT  * from Categories", objConnection)
+               If objConnection.State = ConnectionState.Open Then
+                   daDataAdapter.Fill(dtDataTable)
+                   dvDataView = New DataView(dtDataTable)
 
-               DataGrid1.DataSource = dvDataView
-               DataGrid1.DataBind()
+                   DataGrid1.DataSource = dvDataView
+                   DataGrid1.DataBind()
 
-               Session("Customers") = dvDataView
+                   Session("Customers") = dvDataView
+
+               End If
+           Finally
+               ' Closed even when the query or the binding throws, so the pool gets it back.
                objConnection.Close()
-
-           End If
+           End Try
 
 	End Sub
 

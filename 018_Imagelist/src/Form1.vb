@@ -37,7 +37,7 @@ Partial Public Class Form1
 
         Dim myGraphics As Graphics
 
-        myGraphics = Me.CreateGraphics
+        myGraphics = e.Graphics
 
         Dim myBrush As Brush
 
@@ -48,6 +48,7 @@ Partial Public Class Form1
         myFont = New Font("Times New Roman", 12, FontStyle.Regular, GraphicsUnit.Point)
 
         myGraphics.DrawString("Great Googly Moogly", myFont, myBrush, 40, 8)
+        myFont.Dispose()
     End Sub
 
     Private Sub cbIcons_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles cbIcons.DrawItem

@@ -82,6 +82,7 @@ Namespace System.Management
     End Class
 
     Public Class ManagementObject
+        Inherits System.ComponentModel.Component
         Public ReadOnly Properties As New PropertyDataCollection
 
         Friend Sub New()
