@@ -41,45 +41,48 @@ Public Class WebForm1
             Dim cnData As New System.Data.SqlClient.SqlConnection(strConnection)
 
             cnData.Open()
+            Try
+                'Populate the dropdown list
+                Dim daCategories As New System.Data.SqlClient.SqlDataAdapter("SELECT CategoryID, CategoryName from Categories", cnData)
 
-            'Populate the dropdown list
-            Dim daCategories As New System.Data.SqlClient.SqlDataAdapter("SELECT CategoryID, CategoryName from Categories", cnData)
+                If cnData.State = ConnectionState.Open Then
+                    daCategories.Fill(dtCategoryTable)
+                    With ddCategories
+                        .DataSource = dtCategoryTable
+                        .DataTextField = "CategoryName"
+                        ' This makes SelectedValue a CategoryID, which the product filters compare
+                        ' against.
+                        .DataValueField = "CategoryID"  'Behind the scenes
+                        .DataBind()
+                    End With
+                End If
 
-            If cnData.State = ConnectionState.Open Then
-                daCategories.Fill(dtCategoryTable)
-                With ddCategories
-                    .DataSource = dtCategoryTable
-                    .DataTextField = "CategoryName"
-                    ' This makes SelectedValue a CategoryID, which the product filters compare
-                    ' against.
-                    .DataValueField = "CategoryID"  'Behind the scenes
-                    .DataBind()
-                End With
-            End If
-
-            'Populate the datagrid
-            Dim daProducts As New System.Data.SqlClient.SqlDataAdapter("SELECT ProductID, CategoryID, ProductName, UnitPrice from Products", cnData)
+                'Populate the datagrid
+                Dim daProducts As New System.Data.SqlClient.SqlDataAdapter("SELECT ProductID, CategoryID, ProductName, UnitPrice from Products", cnData)
 
 
-            If cnData.State = ConnectionState.Open Then
-                daProducts.Fill(dtProductTable)
-                ' This stored table is what every later handler edits and rebinds, so it must be
-                ' set before any postback arrives.
-                Session("Products") = dtProductTable
-                dvProductView = New DataView(dtProductTable)
-                ' UpdateDataView also uses DefaultView, so this request and later ones filter the
-                ' same view.
-                dvProductView = dtProductTable.DefaultView
-                'Default to the first choice in the list
-                ddCategories.SelectedIndex = 0
-                dvProductView.RowFilter = "CategoryID='" & ddCategories.SelectedValue & "'"
-                With DataGrid1
-                    .DataSource = dvProductView
-                    .DataBind()
-                End With
-            End If
+                If cnData.State = ConnectionState.Open Then
+                    daProducts.Fill(dtProductTable)
+                    ' This stored table is what every later handler edits and rebinds, so it must be
+                    ' set before any postback arrives.
+                    Session("Products") = dtProductTable
+                    dvProductView = New DataView(dtProductTable)
+                    ' UpdateDataView also uses DefaultView, so this request and later ones filter the
+                    ' same view.
+                    dvProductView = dtProductTable.DefaultView
+                    'Default to the first choice in the list
+                    ddCategories.SelectedIndex = 0
+                    dvProductView.RowFilter = "CategoryID='" & ddCategories.SelectedValue & "'"
+                    With DataGrid1
+                        .DataSource = dvProductView
+                        .DataBind()
+                    End With
+                End If
 
-            cnData.Close()
+            Finally
+                ' Closed even when a query or the binding throws, so the pool gets it back.
+                cnData.Close()
+            End Try
             ' This counts all products in the category, not just the rows on the current page.
             lblRecords.Text = dvProductView.Count.ToString & " items in this category."
 
