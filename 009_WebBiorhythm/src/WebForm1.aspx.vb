@@ -137,13 +137,15 @@ Public Class WebForm1
         Next i
 
         Dim font As New Font("Arial", 10)
+        ' Each read of GenericTypographic makes a new StringFormat, so one is kept and disposed.
+        Dim sf As StringFormat = StringFormat.GenericTypographic
 
         'Draw "Today" text just under the chart. (In the middle, and centered)
         sText = "Today: " & String.Format(DateTime.Today.ToLongDateString)
         ' Passing Integer.MaxValue as the width keeps the text on one line, and GenericTypographic
         ' leaves out padding so the width centres exactly. For example, a 180-pixel-wide text
         ' starts at sFromLeft + 15.
-        sSize = g.MeasureString(sText, font, Integer.MaxValue, StringFormat.GenericTypographic)
+        sSize = g.MeasureString(sText, font, Integer.MaxValue, sf)
         iTextWidth = sSize.Width
         g.DrawString(sText, font, Brushes.Black, CSng(sFromLeft + 105 - (iTextWidth / 2)), sFromTop + 60)
 
@@ -160,13 +162,13 @@ Public Class WebForm1
 
         'Second one centered
         sText = "Physical"
-        sSize = g.MeasureString(sText, font, Integer.MaxValue, StringFormat.GenericTypographic)
+        sSize = g.MeasureString(sText, font, Integer.MaxValue, sf)
         iTextWidth = sSize.Width
         g.DrawString(sText, font, Brushes.Blue, CSng(sFromLeft + 105 - (iTextWidth / 2)), sFromTop - 70)
 
         'Third on the right
         sText = "Intellectual"
-        sSize = g.MeasureString(sText, font, Integer.MaxValue, StringFormat.GenericTypographic)
+        sSize = g.MeasureString(sText, font, Integer.MaxValue, sf)
         iTextWidth = sSize.Width
         ' The text ends at the box's right edge, sFromLeft + 210.
         g.DrawString(sText, font, Brushes.Green, sFromLeft + 210 - iTextWidth, sFromTop - 70)
@@ -190,6 +192,7 @@ Public Class WebForm1
             Page.Cache.Item("iImageNumber") = iImageNumber
         End SyncLock
 
+        sf.Dispose()
         font.Dispose()
         iBitmap.Dispose()
         g.Dispose()

@@ -93,7 +93,9 @@ Public Class Biorhythm
         Loop
         ' Text:
         Dim s As String = "Today: " & String.Format(Date.Today.ToLongDateString)
-        Dim sz As SizeF = g.MeasureString(s, Font, Integer.MaxValue, StringFormat.GenericTypographic)
+        ' Each read of GenericTypographic makes a new StringFormat, so one is kept and disposed.
+        Dim sf As StringFormat = StringFormat.GenericTypographic
+        Dim sz As SizeF = g.MeasureString(s, Font, Integer.MaxValue, sf)
         Dim iText As Integer
         iText = CInt(sz.Width)
         ' Centres the text on the 105 pixel midpoint, so a 60 pixel wide string starts at 75.
@@ -104,16 +106,17 @@ Public Class Biorhythm
         g.DrawString("-100", Font, Brushes.Black, iFromLeft + 215, iFromTop + 48)
         g.DrawString("Emotional", Font, Brushes.Red, iFromLeft, iFromTop - 70)
         s = "Physical"
-        sz = g.MeasureString(s, Font, Integer.MaxValue, StringFormat.GenericTypographic)
+        sz = g.MeasureString(s, Font, Integer.MaxValue, sf)
         iText = CInt(sz.Width)
         g.DrawString(s, Font, Brushes.Blue, CType(iFromLeft + 105 - iText / 2, Single), iFromTop - 70)
         s = "Intellectual"
-        sz = g.MeasureString(s, Font, Integer.MaxValue, StringFormat.GenericTypographic)
+        sz = g.MeasureString(s, Font, Integer.MaxValue, sf)
         iText = CInt(sz.Width)
         ' Right-aligned so the text ends at the right edge of the band.
         g.DrawString(s, Font, Brushes.Green, iFromLeft + 210 - iText, iFromTop - 70)
         ' Draw Button:
         ControlPaint.DrawComboButton(g, rButtonRectangle, ButtonState.Normal)
+        sf.Dispose()
     End Sub
     <Category("Birthday"), Description("Enter the birthday to generate biorythms")> _
     Public Property Birthdate() As DateTime
