@@ -54,8 +54,7 @@ Public Class TextValidator
             addPropertyValue(CType(extendee, Control))         'create extended properties
             ' The box's back color at the time it is extended is kept as its valid color and
             ' restored after each successful check.
-            addPropertyValue(CType(extendee, Control)).validColor = _
-                CType(extendee.backcolor, System.Drawing.Color)
+            addPropertyValue(CType(extendee, Control)).validColor = CType(extendee, Control).BackColor
             Return True                     'return true to extend this object
         End If
         Return False                        'return false to not extend this object
@@ -159,14 +158,12 @@ Public Class TextValidator
 
     'validate the control based on properties assigned by the user
     Private Function ValidateProps(ByVal ctrl As Control) As String
-        Dim ctrlTb As Control
         Dim ctrlProps As TextExtendedProperties
-        ctrlTb = ctrl
         ' An entry always exists here, because the handler is attached only alongside one.
         ctrlProps = CType(htTextProps(ctrl), TextExtendedProperties)
         If ctrlProps.Required Then
             ' A required but empty box fails before any pattern check.
-            If ctrlTb.Text.Length < 1 Then
+            If ctrl.Text.Length < 1 Then
                 ctrl.BackColor = ctrlProps.errColor
                 Return "This field requires an entry."
             End If
@@ -180,45 +177,45 @@ Public Class TextValidator
             ' to Case Else.
             Select Case ctrlProps.regularExp
                 'match the regular expression first to the input pattern
-                Case CType(1, String)            'USPhone
+                Case CStr(ValidateStrings.USPhone)
                     ' Anchored, so the whole text must be the number: "x555-1234y" fails.
                     Dim phoneObj As New Regex("^((\(\d{3}\) ?)|(\d{3}-))?\d{3}-\d{4}$")
-                    Dim phoneMatch As Match = phoneObj.Match(ctrlTb.Text)
+                    Dim phoneMatch As Match = phoneObj.Match(ctrl.Text)
                     If (Not phoneMatch.Success) Then
                         ctrl.BackColor = ctrlProps.errColor
                         Return "This field requires a valid phone number."
                     End If
 
 
-                Case CType(2, String)           'Social Security Number
+                Case CStr(ValidateStrings.SocialSecurity)
                     Dim socSecObj As New Regex("^\d{3}-\d{2}-\d{4}$")
-                    Dim socSecMatch As Match = socSecObj.Match(ctrlTb.Text)
+                    Dim socSecMatch As Match = socSecObj.Match(ctrl.Text)
                     If (Not socSecMatch.Success) Then
                         ctrl.BackColor = ctrlProps.errColor
                         Return "This field requires a Social Security Number."
                     End If
 
-                Case CType(3, String)           'Zip Code
+                Case CStr(ValidateStrings.ZipCode)
                     ' Accepts only five digits with an optional four-digit suffix, for example
                     ' "12345" or "12345-6789".
                     Dim zipObj As New Regex("^\d{5}(-\d{4})?$")
-                    Dim zipMatch As Match = zipObj.Match(ctrlTb.Text)
+                    Dim zipMatch As Match = zipObj.Match(ctrl.Text)
                     If (Not zipMatch.Success) Then
                         ctrl.BackColor = ctrlProps.errColor
                         Return "This field requires a valid Zip Code."
                     End If
 
-                Case CType(4, String)           'URL
+                Case CStr(ValidateStrings.URL)
                     Dim urlObj As New Regex("http://([\w-]+\.)+[\w-]+(/[\w-./?%&=]*)?")
-                    Dim urlMatch As Match = urlObj.Match(ctrlTb.Text)
+                    Dim urlMatch As Match = urlObj.Match(ctrl.Text)
                     If (Not urlMatch.Success) Then
                         ctrl.BackColor = ctrlProps.errColor
                         Return "This field requires a valid Web Address."
                     End If
 
-                Case CType(5, String)           'Internet e-mail
+                Case CStr(ValidateStrings.InternetEmail)
                     Dim eMailObj As New Regex("\w+([-+.]\w+)*@\w+([-.]\w+)*\.\w+([-.]\w+)*")
-                    Dim eMailMatch As Match = eMailObj.Match(ctrlTb.Text)
+                    Dim eMailMatch As Match = eMailObj.Match(ctrl.Text)
                     If (Not eMailMatch.Success) Then
                         ctrl.BackColor = ctrlProps.errColor
                         Return "This field requires a valid email address."
