@@ -30,7 +30,7 @@ Public Class DistanceEditor
       With nudwn
          .Size = New System.Drawing.Size(50, 150)
          .Minimum = 0
-         .Maximum = CDec(10000)
+         .Maximum = 10000
          .Hexadecimal = False
          ' A stored value outside 0 to 10000 makes this assignment throw.
          .Value = CDec(CInt(value))

@@ -41,7 +41,7 @@ Partial Class Form1
         Me.PlutonicNebulizer1.FourDimensions.Y = 4
         Me.PlutonicNebulizer1.FourDimensions.Z = 54
         Me.PlutonicNebulizer1.PhoneNumber = CType(AppSettingsReader1.GetValue("PlutonicNebulizer1.PhoneNumber", GetType(System.String)), String)
-        Me.PlutonicNebulizer1.Targeting = CType(1, PropertyExamples.Target)
+        Me.PlutonicNebulizer1.Targeting = PropertyExamples.Target.Earth
         Me.PlutonicNebulizer1.WideBlast = CType(AppSettingsReader1.GetValue("PlutonicNebulizer1.WideBlast", GetType(System.Boolean)), Boolean)
         '
         'PropertyGrid1
