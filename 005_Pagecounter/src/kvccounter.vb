@@ -32,11 +32,9 @@ Public Class PageCounter
     End Property
  
     Protected Overrides Sub Render(ByVal output As HtmlTextWriter)
-        Dim oVal As System.IO.TextWriter
         ' For example, 12345 shows as "12,345" and 0 shows as "0".
         Dim sCounter As String = Format(iCounter, "##,##0")
 
-        oVal = output.InnerWriter
         With output
             .RenderBeginTag(HtmlTextWriterTag.Table)
                 .AddAttribute(HtmlTextWriterAttribute.Cols, "3")
@@ -126,7 +124,7 @@ Public Class PageCounter
         End Using
     End Sub
 
-    Private Sub WebCustomControl1_Init(ByVal sender As Object, _
+    Private Sub PageCounter_Init(ByVal sender As Object, _
               ByVal e As System.EventArgs) Handles MyBase.Init
         ' "./" resolves against the page's folder, so every page in that folder shares one file.
         sfilename = Page.Server.MapPath("./pagecounter.xml")
