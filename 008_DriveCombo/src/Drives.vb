@@ -57,7 +57,7 @@ Partial Public Class Drives
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Drives_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' All the WMI queries below run on the UI thread, so the form does not respond until
         ' they finish.
@@ -116,7 +116,6 @@ Partial Public Class Drives
 
         For Each mgtObject In mgtObjectSearcher.Get()
             drive = New driveInfo
-            sDrive = ""
             sDrive = CType(mgtObject.Properties("DeviceID").Value, String)
             drive.DriveLetter = sDrive
             cbDrives.ValueMember = sDrive
@@ -172,7 +171,6 @@ Partial Public Class Drives
         If e.Index < 0 Then Exit Sub
 
         ' Indent every item after the first.
-        indent = 0
         ' Desktop sits flush left, and every drive is indented 10 pixels below it.
         If e.Index = 0 Then
             indent = 0
@@ -180,17 +178,16 @@ Partial Public Class Drives
             indent = 10
         End If
 
-        Dim drive As New driveInfo
+        Dim drive As driveInfo
 
         ' e.Index is used directly on alDrives. This only works while the combo items and
         ' alDrives line up one to one.
         drive = CType(alDrives.Item(e.Index), driveInfo)
 
         Dim sText As String = drive.DriveDescription
-        Dim ivalue As Int32 = drive.DriveImage
 
         ' Get the drive's image
-        Dim img As System.Drawing.Bitmap = CType(Me.ilDrives.Images(ivalue), System.Drawing.Bitmap)
+        Dim img As Image = Me.ilDrives.Images(drive.DriveImage)
 
 
         ' Black is the default text colour. It is swapped for white when the item is selected,
@@ -262,9 +259,8 @@ Partial Public Class Drives
 
     End Sub
     Private Sub cbDrives_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbDrives.SelectedIndexChanged
-        Dim drive As New driveInfo
+        Dim drive As driveInfo
         Dim mgtObject As ManagementObject
-        Dim ipos As Integer
         Dim mprop As PropertyData
 
 
@@ -282,10 +278,8 @@ Partial Public Class Drives
 
         ' The quoted DeviceID forms a WMI object path such as Win32_LogicalDisk.DeviceID='C:'.
         Dim sDriveName As String = "'" & drive.DriveLetter & "'"
-        Dim sProperty As String = ""
         Dim defaultImage As Integer = 0
-        ipos = 0
-        mgtObject = New ManagementObject("Win32_LogicalDisk.DeviceID=" & sDriveName & "")
+        mgtObject = New ManagementObject("Win32_LogicalDisk.DeviceID=" & sDriveName)
 
         With lvDriveInfo
             .Items.Clear()
@@ -305,13 +299,13 @@ Partial Public Class Drives
                     ' Bytes are divided by 1,000,000 and rounded, so 500,107,862,016 bytes
                     ' shows as "500,108 Mb ". Single keeps about seven significant digits,
                     ' which is enough for this rounding.
-                    li.SubItems.Add(CType(String.Format("{0:##,##0}", CType(mprop.Value, Single) / 1000000), String) & " Mb ")
+                    li.SubItems.Add(String.Format("{0:##,##0}", CType(mprop.Value, Single) / 1000000) & " Mb ")
                 ElseIf mprop.Name.Equals("DriveType") Then
                     li.SubItems.Add(aDriveType(CType(mprop.Value, Short)))
                 ElseIf mprop.Name.Equals("MediaType") Then
                     li.SubItems.Add(aMediaType(CType(mprop.Value, Short)))
                 Else
-                    li.SubItems.Add(CType(mprop.Value.ToString(), String))
+                    li.SubItems.Add(mprop.Value.ToString())
                 End If
 
                 lvDriveInfo.Items.Add(li)
