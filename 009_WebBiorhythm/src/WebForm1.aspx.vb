@@ -82,7 +82,7 @@ Public Class WebForm1
     ''' </summary>
     Private Sub buildBitmap()
         Dim iBitmap As Bitmap
-        Dim labelLayout As string
+        Dim sImageFile As string
         iBitmap = New Bitmap(300, 175, Imaging.PixelFormat.Format32bppArgb)
         Dim g As Graphics = Graphics.FromImage(iBitmap)
         Dim iTextWidth As Integer
@@ -141,7 +141,7 @@ Public Class WebForm1
         Dim sf As StringFormat = StringFormat.GenericTypographic
 
         'Draw "Today" text just under the chart. (In the middle, and centered)
-        sText = "Today: " & String.Format(DateTime.Today.ToLongDateString)
+        sText = "Today: " & DateTime.Today.ToLongDateString
         ' Passing Integer.MaxValue as the width keeps the text on one line, and GenericTypographic
         ' leaves out padding so the width centres exactly. For example, a 180-pixel-wide text
         ' starts at sFromLeft + 15.
@@ -178,12 +178,12 @@ Public Class WebForm1
             iImageNumber = CInt(Page.Cache.Item("iImageNumber"))
             ' The leading slash resolves from the site root, so the images folder must exist there
             ' and the worker process must be able to write to it.
-            labelLayout = Server.MapPath("/webbiorhythm/images/biorhythm" & iImageNumber & ".bmp")
-            If System.IO.File.Exists(labelLayout) = True Then
-                System.IO.File.Delete(labelLayout)
+            sImageFile = Server.MapPath("/webbiorhythm/images/biorhythm" & iImageNumber & ".bmp")
+            If System.IO.File.Exists(sImageFile) = True Then
+                System.IO.File.Delete(sImageFile)
             End If
 
-            iBitmap.Save(labelLayout)
+            iBitmap.Save(sImageFile)
             Dim sImagePath As String = "\WebBiorhythm\Images\biorhythm" & iImageNumber & ".bmp"
             Image1.ImageUrl = sImagePath
             ' The counter moves on after each save, so consecutive charts get different file names
@@ -247,11 +247,10 @@ Public Class WebForm1
     ''' </summary>
     Private Sub updateArrays()
         Dim x As Integer
-        Dim sPhysical, sEmotional, sIntellectual As Integer
+        Dim iPhysical, iEmotional, iIntellectual As Integer
         Dim iDayCounter As Integer
         Dim dtcounter As DateTime
-        Dim dtinterval As New TimeSpan(7, 0, 0, 0)
-        Dim interval As System.TimeSpan = dtinterval
+        Dim interval As New TimeSpan(7, 0, 0, 0)
 
         dtcounter = dToday.Subtract(interval)
         ' The day count and date move together, so point x uses day idaysAlive - 7 + x.
@@ -259,14 +258,14 @@ Public Class WebForm1
 
         For x = 0 To 14
             'Update our arrays
-            sPhysical = PhysicalValue(iDayCounter, dtcounter)
-            pPhysical(x) = New PointF(sFromLeft + (x * 15), sFromTop - (sPhysical * 0.5))
+            iPhysical = PhysicalValue(iDayCounter, dtcounter)
+            pPhysical(x) = New PointF(sFromLeft + (x * 15), sFromTop - (iPhysical * 0.5))
 
-            sEmotional = EmotionalValue(iDayCounter, dtcounter)
-            pEmotional(x) = New PointF(sFromLeft + (x * 15), sFromTop - (sEmotional * 0.5))
+            iEmotional = EmotionalValue(iDayCounter, dtcounter)
+            pEmotional(x) = New PointF(sFromLeft + (x * 15), sFromTop - (iEmotional * 0.5))
 
-            sIntellectual = IntellectualValue(iDayCounter, dtcounter)
-            pIntellectual(x) = New PointF(sFromLeft + (x * 15), sFromTop - (sIntellectual * 0.5))
+            iIntellectual = IntellectualValue(iDayCounter, dtcounter)
+            pIntellectual(x) = New PointF(sFromLeft + (x * 15), sFromTop - (iIntellectual * 0.5))
             iDayCounter = iDayCounter + 1
             dtcounter = dtcounter.AddDays(1)
         Next x
@@ -321,7 +320,7 @@ Public Class WebForm1
         If Not IsNumeric(DropDownList1.SelectedItem.Text) Then
             Exit Sub
         End If
-        Year = CInt(DropDownList1.SelectedItem.Text.ToString())
+        Year = CInt(DropDownList1.SelectedItem.Text)
         ' The day is clamped to fit the chosen year. For example, today being 29 February with
         ' 1946 chosen gives 28 February. Without this, New DateTime throws
         ' ArgumentOutOfRangeException.
@@ -350,32 +349,32 @@ Public Class WebForm1
         prg = PhysicalValue(idaysAlive, dToday)
         irg = IntellectualValue(idaysAlive, dToday)
 
-        Dim sEmtional, sPhysical, sIntellectual, sTotal As String
+        Dim sEmotional, sPhysical, sIntellectual, sTotal As String
 
-        sEmtional = "Emotional: " & erg.ToString & vbCrLf & vbCrLf
+        sEmotional = "Emotional: " & erg.ToString & vbCrLf & vbCrLf
         Select Case erg
             Case -100 To -50
                 'Is in a very negative phase and will be inclined to be withdrawn and less cooperative. You may also be very irritated and negative about those things that occur in your everyday life.
-                sEmtional = sEmtional & " You are in a very negative phase and inclined to be withdrawn and less cooperative. You may also be very irritated and negative about those things that occur in your everyday life."
+                sEmotional = sEmotional & " You are in a very negative phase and inclined to be withdrawn and less cooperative. You may also be very irritated and negative about those things that occur in your everyday life."
                 'Prediction One of these critical days occurs between phases (or days of High and Low sums). While the "critical day" is very inconsistent and unpredictable a pattern is preserved over time. Thus, when a "critical day" occurs it will always last for the same length of time. In addition, if you keep a journal of these "critical days", you will see a specific pattern develop. For instance, the quality of the critical day might last longer, two days for example, certain individuals may have critical day that, if it happens in mid-week and is longer, could interfere with the ability to work each day without responding to fatigue, stress or even illness.
             Case -49 To -1
                 'Is in a negative phase and may be slightly inclined to be withdrawn, less cooperative, also may be irritated and negative about everyday things.
-                sEmtional = sEmtional & " You are in a negative phase and can be slightly inclined to be withdrawn, less cooperative, also can be irritated and negative about everyday things."
+                sEmotional = sEmotional & " You are in a negative phase and can be slightly inclined to be withdrawn, less cooperative, also can be irritated and negative about everyday things."
             Case 0
                 'Today is a transition from one day to the next and is called a critical day because it is then that we are most prone to accident, instability and error.
-                sEmtional = sEmtional & " Today is a transition from one phase to the other is called a critical day because it is then that we are most prone to accident, instability and error. "
-                sEmtional = sEmtional & " This period may last for up to 48 hours, so it is important to be aware of when these critical days are going to occur so that you can plan ahead and effectively make an adjustment. "
+                sEmotional = sEmotional & " Today is a transition from one phase to the other is called a critical day because it is then that we are most prone to accident, instability and error. "
+                sEmotional = sEmotional & " This period may last for up to 48 hours, so it is important to be aware of when these critical days are going to occur so that you can plan ahead and effectively make an adjustment. "
                 'Prediction One of these critical days occurs between phases (or days of High and Low sums). While the "critical day" is very inconsistent and unpredictable a pattern is preserved over time. Thus, when a "critical day" occurs it will always last for the same length of time. In addition, if you keep a journal of these "critical days", you will see a specific pattern develop. For instance, the quality of the critical day might last longer, two days for example, certain individuals may have critical day that, if it happens in mid-week and is longer, could interfere with the ability to work each day without responding to fatigue, stress or even illness.
             Case 1 To 50
                 'Is in a positive phase and may be inclined to be outgoing and cooperative.
-                sEmtional = sEmtional & " You are in a positive phase and inclined to be outgoing and cooperative."
+                sEmotional = sEmotional & " You are in a positive phase and inclined to be outgoing and cooperative."
             Case Else
                 'Is in a very positive phase and will be at his/her emotional peak. Will be inclined to be very outgoing and cooperative. Little things will not bother this person.
-                sEmtional = sEmtional & " You are in a very positive phase and at your emotional peak. You will be inclined to be very outgoing and cooperative. Little things will not bother you."
+                sEmotional = sEmotional & " You are in a very positive phase and at your emotional peak. You will be inclined to be very outgoing and cooperative. Little things will not bother you."
         End Select
 
         ' sTotal is still Nothing here, and String.Concat treats it as empty.
-        sTotal = String.Concat(sTotal, sEmtional, vbCrLf, vbCrLf)
+        sTotal = String.Concat(sTotal, sEmotional, vbCrLf, vbCrLf)
 
         sPhysical = "Physical: " & prg.ToString & vbCrLf & vbCrLf
         Select Case prg
