@@ -66,7 +66,6 @@ Public Class WebForm1
                     ' This stored table is what every later handler edits and rebinds, so it must be
                     ' set before any postback arrives.
                     Session("Products") = dtProductTable
-                    dvProductView = New DataView(dtProductTable)
                     ' UpdateDataView also uses DefaultView, so this request and later ones filter the
                     ' same view.
                     dvProductView = dtProductTable.DefaultView
@@ -86,11 +85,11 @@ Public Class WebForm1
             ' This counts all products in the category, not just the rows on the current page.
             lblRecords.Text = dvProductView.Count.ToString & " items in this category."
 
-        End If 'End Page_Load
+        End If
     End Sub
 
     Private Sub ddCategories_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ddCategories.SelectedIndexChanged
-        'Populate the Prroducts datagrid
+        'Populate the Products datagrid
         UpdateDataView()
 
         'Set to first page and rebind
@@ -167,7 +166,6 @@ Public Class WebForm1
     End Sub
 
     Private Sub DataGrid1_DeleteCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles DataGrid1.DeleteCommand
-        Dim intSelectedIndex As Integer = e.Item.ItemIndex
         Dim dvrRowView As DataRowView
         Dim strRowFilter As String
 
