@@ -45,21 +45,19 @@ Public Class Form1
 
     Private Sub cbFindString_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles cbFindString.KeyPress
 
-        Dim sTemp As String
-
-        sTemp = String.Empty
-
         Select Case Asc(e.KeyChar)
-            Case 37, 38, 39, 40, 46
+            ' Arrow keys and Delete raise no KeyPress, so these codes only match the characters
+            ' % & ' ( and .
+            Case Keys.Left, Keys.Up, Keys.Right, Keys.Down, Keys.Delete
                 e.Handled = True
-            Case 13
+            Case Keys.Enter
                 cbFindString.DroppedDown = False
             Case Else
                 Select Case Asc(e.KeyChar)
-                    Case 27
+                    Case Keys.Escape
                         cbFindString.SelectedIndex = -1
                         cbFindString.Text = ""
-                    Case 8
+                    Case Keys.Back
                         ' Backspace completes against the text minus its last character; the
                         ' length check keeps Remove off a negative index.
                         If cbFindString.Text.Length > 0 Then AutoComplete(cbFindString, cbFindString.Text.Remove(cbFindString.Text.Length - 1, 1))
