@@ -63,12 +63,12 @@ Public Class Biorhythm
         Dim g As Graphics = pe.Graphics
 
         ' Background Rectangle:
-        Dim rectf As Rectangle = New Rectangle(CType(iFromLeft, Integer), CType(iFromTop - 55, Integer), 210, 110)
+        Dim rChart As Rectangle = New Rectangle(CType(iFromLeft, Integer), CType(iFromTop - 55, Integer), 210, 110)
         ' The band spans 55 pixels above and below the baseline, 5 more than the curves' 50 pixel
         ' swing, and 210 pixels across for 14 steps of 15.
-        g.FillRectangle(Brushes.Bisque, rectf)
+        g.FillRectangle(Brushes.Bisque, rChart)
         ' Draw the rectangle to the graphics.
-        g.DrawRectangle(Pens.Black, rectf)
+        g.DrawRectangle(Pens.Black, rChart)
 
         ' Bottom Line:
         With g
@@ -92,7 +92,7 @@ Public Class Biorhythm
             x += 1
         Loop
         ' Text:
-        Dim s As String = "Today: " & String.Format(Date.Today.ToLongDateString)
+        Dim s As String = "Today: " & Date.Today.ToLongDateString
         ' Each read of GenericTypographic makes a new StringFormat, so one is kept and disposed.
         Dim sf As StringFormat = StringFormat.GenericTypographic
         Dim sz As SizeF = g.MeasureString(s, Font, Integer.MaxValue, sf)
@@ -141,10 +141,9 @@ Public Class Biorhythm
     ''' sin 0.817, giving 82.
     ''' </summary>
     Private Function GetValue(ByVal daysAliveNow As Integer, ByVal datefor As DateTime, ByVal Cycle As Integer) As Integer
-        Dim daysTotal As Integer = daysAliveNow
         ' Zero results only when the product rounds to zero, such as at day 0 or day 14 of the
         ' 28-day cycle.
-        Return CType(Math.Sin(Convert.ToDouble(DegreeToRadian(CType(daysTotal * (360 / Cycle), Decimal)))) * 100, Integer)
+        Return CType(Math.Sin(Convert.ToDouble(DegreeToRadian(CType(daysAliveNow * (360 / Cycle), Decimal)))) * 100, Integer)
     End Function
     Private Function PhysicalValue(ByVal daysAliveNow As Integer, ByVal datefor As DateTime) As Integer
         Return GetValue(daysAliveNow, datefor, 23)
@@ -161,8 +160,7 @@ Public Class Biorhythm
     ''' </summary>
     Private Sub updateArrays()
         ' Create time span
-        Dim oneday As New TimeSpan(7, 0, 0, 0)
-        Dim span As TimeSpan = oneday
+        Dim span As New TimeSpan(7, 0, 0, 0)
 
         ' Past seven days
         Dim dNow As DateTime = dToday.Subtract(span)
