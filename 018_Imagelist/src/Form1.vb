@@ -57,10 +57,10 @@ Partial Public Class Form1
         ' DrawItem can arrive with index -1 when there is no item to draw, and reading Items(-1)
         ' would throw.
         If e.Index < 0 Then Exit Sub
-        Dim images As Image = CType(cbIcons.Items(e.Index), Image)
+        Dim img As Image = CType(cbIcons.Items(e.Index), Image)
         ' This centers the icon vertically. For example, a 36-pixel item holding a 32-pixel icon
         ' gets a 2-pixel top offset.
-        e.Graphics.DrawImage(images, 5, e.Bounds.Top + (e.Bounds.Height - images.Height) \ 2)
+        e.Graphics.DrawImage(img, 5, e.Bounds.Top + (e.Bounds.Height - img.Height) \ 2)
 
     End Sub
 End Class
